@@ -332,7 +332,7 @@ Public Class Form1
                         Q_Head_ROV = Trim(lines(1))
                         Q_Depth_ROV = Trim(lines(2))
                         Q_Alt_ROV = Trim(lines(3))
-                        Q_Pitch_ROV = Trim(lines(5))
+                        Q_Pitch_ROV = lines(5).Trim()
                         Q_Roll_ROV = Trim(lines(4))
                     End If
                     TextBox3.Invoke(Sub() TextBox3.Text = data)
@@ -345,12 +345,12 @@ Public Class Form1
 
     End Sub
     Private Sub Receive4()
-        Dim pos_inicio, pos_fim As Integer
+        Dim pos_inicio, pos_fim, lidos As Integer
         Dim buffer As Byte()
         While clientSocket4.Connected
             buffer = New Byte(clientSocket4.ReceiveBufferSize) {}
-            serverStream4.Read(buffer, 0, CInt(clientSocket4.ReceiveBufferSize))
-            Dados_4 = System.Text.Encoding.ASCII.GetString(buffer)
+            lidos = serverStream4.Read(buffer, 0, CInt(clientSocket4.ReceiveBufferSize))
+            Dados_4 = System.Text.Encoding.ASCII.GetString(buffer, 0, lidos)
             Label2.Invoke(Sub() Label2.Text = Label2.Text + Dados_4)
             ' Three reads are gathered before parsing, so a sentence split across reads can still
             ' be found.
@@ -469,7 +469,7 @@ Public Class Form1
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.CheckedChanged
-
+        Le_ini()
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
