@@ -12,8 +12,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Reads four TCP feeds on their own threads into shared string fields, and Timer1 packs the latest
-''' values onto two serial ports. The reader threads are foreground threads, so they keep the
-''' process alive.
+''' values onto two serial ports. The reader threads are foreground threads; closing the form
+''' closes their clients, which ends them.
 ''' </summary>
 Public Class Form1
     Dim clientSocket1 As TcpClient
@@ -70,6 +70,8 @@ Public Class Form1
         Dim contador As Integer
 
         arquivo_ini = "c:\QTZSOIS\QTZSOIS.Ini"
+        ' A short settings file makes LineInput throw before FileClose, leaving file 1 open.
+        FileClose(1)
         FileOpen(1, arquivo_ini, OpenMode.Input)
         If RadioButton2.Checked = True Then
             ' With ROV 2 selected, the first block of 14 lines is skipped: 4 addresses, 4 ports, 4
@@ -183,23 +185,32 @@ Public Class Form1
 
     End Sub
     ''' <summary>
-    ''' Starts new readers on the existing clients without reconnecting, so conectaCanais must have
-    ''' run first. A reader whose client is no longer connected exits at once.
+    ''' Starts a new reader, on the existing client and without reconnecting, for each channel whose
+    ''' reader has ended; before conectaCanais it does nothing. A reader whose client is no longer
+    ''' connected, or whose feed has closed, exits at once.
     ''' </summary>
     Public Sub reconectaTCP()
 
-        readThread1 = New Thread(AddressOf Receive1)
-        readThread1.Start()
+        If readThread1 IsNot Nothing AndAlso Not readThread1.IsAlive Then
+            readThread1 = New Thread(AddressOf Receive1)
+            readThread1.Start()
+        End If
 
-        readThread2 = New Thread(AddressOf Receive2)
-        readThread2.Start()
+        If readThread2 IsNot Nothing AndAlso Not readThread2.IsAlive Then
+            readThread2 = New Thread(AddressOf Receive2)
+            readThread2.Start()
+        End If
 
-        readThread3 = New Thread(AddressOf Receive3)
-        readThread3.Start()
+        If readThread3 IsNot Nothing AndAlso Not readThread3.IsAlive Then
+            readThread3 = New Thread(AddressOf Receive3)
+            readThread3.Start()
+        End If
 
 
-        readThread4 = New Thread(AddressOf Receive4)
-        readThread4.Start()
+        If readThread4 IsNot Nothing AndAlso Not readThread4.IsAlive Then
+            readThread4 = New Thread(AddressOf Receive4)
+            readThread4.Start()
+        End If
 
     End Sub
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -226,25 +237,28 @@ Public Class Form1
             ' In VB the array bound is an upper index, so this buffer is one byte longer than the
             ' read size. Unread bytes stay zero and are decoded too.
             buffer = New Byte(clientSocket1.ReceiveBufferSize) {}
-            serverStream1.Read(buffer, 0, CInt(clientSocket1.ReceiveBufferSize))
+            Try
+                If serverStream1.Read(buffer, 0, CInt(clientSocket1.ReceiveBufferSize)) = 0 Then Exit While
+            Catch
+                Exit While
+            End Try
             Dados_1 = System.Text.Encoding.ASCII.GetString(buffer)
 
             ' InStr is 1-based and returns 0 when the text is not found.
             pos_NMEA = InStr(Dados_1, ChaveNMEA_1)
-            pos_fim = InStr(Dados_1, Chr(13))
+            pos_fim = InStr(pos_NMEA + 1, Dados_1, Chr(13))
             If pos_fim = 0 Then
-                pos_fim = InStr(Dados_1, Chr(10))
+                pos_fim = InStr(pos_NMEA + 1, Dados_1, Chr(10))
             End If
             If pos_NMEA <> 0 Then
                 If pos_fim > pos_NMEA Then
-                    ' Mid takes a length, not an end position. With the key at 5 and CR at 40,
-                    ' this returns 40 characters starting at 5.
-                    Dim data As String = Mid(Dados_1, pos_NMEA, pos_fim)
+                    ' Mid takes a length: the sentence runs from the key up to its line end.
+                    Dim data As String = Mid(Dados_1, pos_NMEA, pos_fim - pos_NMEA)
                     Dim lines As String() = data.Split(New Char() {","c})
 
                     ' Controls belong to the UI thread, so this reader updates them through
                     ' Invoke.
-                    TextBox1.Invoke(Sub() TextBox1.Text = Mid(Dados_1, pos_NMEA, pos_fim))
+                    TextBox1.Invoke(Sub() TextBox1.Text = Mid(Dados_1, pos_NMEA, pos_fim - pos_NMEA))
                     If lines.Length > 5 Then
                         ' Field 2 is latitude and field 3 its hemisphere. "S" makes the value
                         ' negative, and field 5 "W" does the same for longitude in field 4.
@@ -275,13 +289,17 @@ Public Class Form1
         Dim buffer As Byte()
         While clientSocket2.Connected
             buffer = New Byte(clientSocket2.ReceiveBufferSize) {}
-            serverStream2.Read(buffer, 0, CInt(clientSocket2.ReceiveBufferSize))
+            Try
+                If serverStream2.Read(buffer, 0, CInt(clientSocket2.ReceiveBufferSize)) = 0 Then Exit While
+            Catch
+                Exit While
+            End Try
             Dados_2 = System.Text.Encoding.ASCII.GetString(buffer)
 
             pos_NMEA = InStr(Dados_2, ChaveNMEA_2)
-            pos_fim = InStr(Dados_2, Chr(13))
+            pos_fim = InStr(pos_NMEA + 1, Dados_2, Chr(13))
             If pos_fim = 0 Then
-                pos_fim = InStr(Dados_2, Chr(10))
+                pos_fim = InStr(pos_NMEA + 1, Dados_2, Chr(10))
             End If
             If pos_fim = 0 Then
                 ' Len counts the whole decoded buffer, trailing zero bytes included. This fallback
@@ -292,7 +310,7 @@ Public Class Form1
                 If pos_fim > pos_NMEA Then
 
 
-                    Dim mensagem As String = Mid(Dados_2, pos_NMEA, pos_fim)
+                    Dim mensagem As String = Mid(Dados_2, pos_NMEA, pos_fim - pos_NMEA)
                     Dim lines As String() = mensagem.Split(New Char() {","c})
                     If lines.Length > 1 Then
                         Q_Head_Ship = lines(1)
@@ -313,17 +331,21 @@ Public Class Form1
         Dim buffer As Byte()
         While clientSocket3.Connected
             buffer = New Byte(clientSocket3.ReceiveBufferSize) {}
-            serverStream3.Read(buffer, 0, CInt(clientSocket3.ReceiveBufferSize))
+            Try
+                If serverStream3.Read(buffer, 0, CInt(clientSocket3.ReceiveBufferSize)) = 0 Then Exit While
+            Catch
+                Exit While
+            End Try
             Dados_3 = System.Text.Encoding.ASCII.GetString(buffer)
 
             pos_NMEA = InStr(Dados_3, ChaveNMEA_3)
-            pos_fim = InStr(Dados_3, Chr(13))
+            pos_fim = InStr(pos_NMEA + 1, Dados_3, Chr(13))
             If pos_fim = 0 Then
-                pos_fim = InStr(Dados_3, Chr(10))
+                pos_fim = InStr(pos_NMEA + 1, Dados_3, Chr(10))
             End If
             If pos_NMEA <> 0 Then
                 If pos_fim > pos_NMEA Then
-                    Dim data As String = Mid(Dados_3, pos_NMEA, pos_fim)
+                    Dim data As String = Mid(Dados_3, pos_NMEA, pos_fim - pos_NMEA)
                     Dim lines As String() = data.Split(New Char() {","c})
                     TextBox3.Invoke(Sub() TextBox3.Text = data)
                     If lines.Length > 5 Then
@@ -332,7 +354,7 @@ Public Class Form1
                         Q_Head_ROV = Trim(lines(1))
                         Q_Depth_ROV = Trim(lines(2))
                         Q_Alt_ROV = Trim(lines(3))
-                        Q_Pitch_ROV = lines(5).Trim()
+                        Q_Pitch_ROV = Trim(lines(5))
                         Q_Roll_ROV = Trim(lines(4))
                     End If
                     TextBox3.Invoke(Sub() TextBox3.Text = data)
@@ -349,7 +371,12 @@ Public Class Form1
         Dim buffer As Byte()
         While clientSocket4.Connected
             buffer = New Byte(clientSocket4.ReceiveBufferSize) {}
-            lidos = serverStream4.Read(buffer, 0, CInt(clientSocket4.ReceiveBufferSize))
+            Try
+                lidos = serverStream4.Read(buffer, 0, CInt(clientSocket4.ReceiveBufferSize))
+            Catch
+                Exit While
+            End Try
+            If lidos = 0 Then Exit While
             Dados_4 = System.Text.Encoding.ASCII.GetString(buffer, 0, lidos)
             Label2.Invoke(Sub() Label2.Text = Label2.Text + Dados_4)
             ' Three reads are gathered before parsing, so a sentence split across reads can still
@@ -358,12 +385,15 @@ Public Class Form1
             conta_evento_4 = conta_evento_4 + 1
             If conta_evento_4 >= 3 Then
                 pos_inicio = InStr(Acumulado_4, ChaveNMEA_4)
-                ' The sentence is cut at the first "W" in the gathered text.
-                pos_fim = InStr(Acumulado_4, "W")
+                ' The sentence ends at the first line end after the key.
+                pos_fim = InStr(pos_inicio + 1, Acumulado_4, Chr(13))
+                If pos_fim = 0 Then
+                    pos_fim = InStr(pos_inicio + 1, Acumulado_4, Chr(10))
+                End If
                 If pos_inicio <> 0 Then
                     If pos_fim > pos_inicio Then
 
-                        Dim data4 As String = Mid(Acumulado_4, pos_inicio, pos_fim)
+                        Dim data4 As String = Mid(Acumulado_4, pos_inicio, pos_fim - pos_inicio)
                         TextBox4.Invoke(Sub() TextBox4.Text = data4)
                         Dim lines4 As String() = data4.Split(New Char() {","c})
                         If lines4.Length > 5 Then
@@ -397,6 +427,15 @@ Public Class Form1
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If clientSocket1 IsNot Nothing Then
             clientSocket1.Close()
+        End If
+        If clientSocket2 IsNot Nothing Then
+            clientSocket2.Close()
+        End If
+        If clientSocket3 IsNot Nothing Then
+            clientSocket3.Close()
+        End If
+        If clientSocket4 IsNot Nothing Then
+            clientSocket4.Close()
         End If
     End Sub
 

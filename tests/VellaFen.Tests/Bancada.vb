@@ -1,11 +1,13 @@
 ''' <summary>
 ''' A TCP feed on 127.0.0.1 for the tests: sends Texto to its client about every 300 ms. A "|" in
-''' Texto splits it into pieces sent 100 ms apart, so that each piece comes in its own read.
+''' Texto splits it into pieces sent 100 ms apart, so that each piece comes in its own read. Texto
+''' Nothing closes the connection.
 ''' </summary>
 Public Class Feed
     Public Texto As String
     Public ReadOnly Porta As Integer
     Private ReadOnly servidor As New TcpListener(IPAddress.Loopback, 0)
+    Private cliente As TcpClient
 
     Public Sub New(texto As String)
         Me.Texto = texto
@@ -16,8 +18,9 @@ Public Class Feed
     End Sub
 
     Private Sub Envia()
-        Dim stream = servidor.AcceptTcpClient().GetStream()
-        Do
+        cliente = servidor.AcceptTcpClient()
+        Dim stream = cliente.GetStream()
+        Do Until Texto Is Nothing
             For Each pedaco In Texto.Split("|"c)
                 Dim bytes = Encoding.ASCII.GetBytes(pedaco)
                 If bytes.Length > 0 Then stream.Write(bytes, 0, bytes.Length)
@@ -25,7 +28,13 @@ Public Class Feed
             Next
             Thread.Sleep(200)
         Loop
+        cliente.Close()
     End Sub
+
+    ''' <summary>True once the program has closed its end of the connection.</summary>
+    Public Function Fechado() As Boolean
+        Return cliente.Client.Poll(0, SelectMode.SelectRead) AndAlso cliente.Available = 0
+    End Function
 End Class
 
 ''' <summary>

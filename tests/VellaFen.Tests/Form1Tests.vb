@@ -40,11 +40,17 @@ Public Class Form1Tests
         Using b As New Bancada(rov1)
             b.Conecta(False)
             Assert.True(Bancada.Espera(Function() b.Texto("Label1") = SOIS), b.Texto("Label1"))
-            Assert.Equal({GPS.TrimEnd(vbLf), GYRO.TrimEnd(vbLf), ROV.TrimEnd(vbLf), "$GPGGA,123520,2330.610,S,04512.300,W"},
+            Assert.Equal({GPS, GYRO, ROV, INERCIAL}.Select(Function(t) t.TrimEnd(vbCr, vbLf)),
                          {b.Texto("TextBox1"), b.Texto("TextBox2"), b.Texto("TextBox3"), b.Texto("TextBox4")})
-            ' North and east leave the ship's position as sent.
-            rov1(0).Texto = "$GPGGA,123519,4807.038,N,01131.000,E,1,08,0.9,545.4,M,46.9,M,,*47" & vbCrLf
-            Assert.True(Bancada.Espera(Function() b.Texto("Label1").EndsWith(",4807.038,01131.000,274.5" & vbCrLf)), b.Texto("Label1"))
+            ' Each keyed sentence is found after another sentence (one with a "W"), and ends at its
+            ' own line end. North and east leave the positions as sent.
+            Dim outra = "$GPGLL,4916.45,N,12311.12,W,225444,A*1D" & vbCrLf
+            Dim novas = {"$GPGGA,123519,4807.038,N,01131.000,E,1,08,0.9,545.4,M,46.9,M,,*47", "$HEHDT,100.0,T*2B", "$PROV,200.0,300.0,20.0,2.0,-2.0", "$GPGGA,123520,1111.000,N,02222.000,E,1,08,0.9,-150.2,M,,,,*37"}
+            For i = 0 To 3
+                rov1(i).Texto = outra & novas(i) & vbCrLf
+            Next
+            Assert.True(Bancada.Espera(Function() b.Texto("Label1") = "1111.000,02222.000,200.0,300.0,20.0,-2.0,2.0,4807.038,01131.000,100.0" & vbCrLf), b.Texto("Label1"))
+            Assert.True(Bancada.Espera(Function() novas.SequenceEqual({b.Texto("TextBox1"), b.Texto("TextBox2"), b.Texto("TextBox3"), b.Texto("TextBox4")})), b.Texto("TextBox1"))
         End Using
     End Sub
 
@@ -87,10 +93,10 @@ Public Class Form1Tests
             rov1(1).Texto = "$HEHDT" & vbCrLf
             rov1(2).Texto = "$PROV,9.9,8.8,7.7" & vbCrLf
             rov1(3).Texto = "$GPGGA,1,2,W" & vbCrLf
-            Assert.True(Bancada.Espera(Function() b.Texto("TextBox2").StartsWith("$HEHDT" & vbCr) AndAlso b.Texto("TextBox3").StartsWith("$PROV,9.9") AndAlso b.Texto("TextBox4") = "$GPGGA,1,2,W"))
+            Assert.True(Bancada.Espera(Function() b.Texto("TextBox2") = "$HEHDT" AndAlso b.Texto("TextBox3") = "$PROV,9.9,8.8,7.7" AndAlso b.Texto("TextBox4") = "$GPGGA,1,2,W"))
             Bancada.Espera(Function() False, 500)
             Assert.Equal(SOIS, b.Texto("Label1"))
-            Assert.Equal(GPS.TrimEnd(vbLf), b.Texto("TextBox1"))
+            Assert.Equal(GPS.TrimEnd(vbCr, vbLf), b.Texto("TextBox1"))
         End Using
     End Sub
 
@@ -100,6 +106,44 @@ Public Class Form1Tests
             b.Conecta(False)
             Assert.True(Bancada.Espera(Function() b.Texto("Label1").StartsWith("-2330.610,-04512.300,", StringComparison.Ordinal)), b.Texto("Label1"))
             Assert.DoesNotContain(vbNullChar, b.Texto("Label1") & b.Texto("Label2"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Reconecta_TCP_reinicia_so_leitores_encerrados()
+        Dim rov1 = Feeds(GPS, GYRO, ROV, INERCIAL)
+        Using b As New Bancada(rov1)
+            Dim reconecta = CType(b.Form.Controls.Find("Button3", True)(0), Button)
+            ' Before Conecta there is no reader to restart.
+            reconecta.PerformClick()
+            b.Conecta(False)
+            Assert.True(Bancada.Espera(Function() b.Texto("Label1") = SOIS), b.Texto("Label1"))
+            ' A feed that closes ends its reader, which no longer spins on empty reads.
+            For Each f In rov1
+                f.Texto = Nothing
+            Next
+            Bancada.Espera(Function() False, 1000)
+            reconecta.PerformClick()
+            Dim antes = Process.GetCurrentProcess().TotalProcessorTime
+            Bancada.Espera(Function() False, 1000)
+            Dim gasto = (Process.GetCurrentProcess().TotalProcessorTime - antes).TotalMilliseconds
+            Assert.True(gasto < 500, gasto & " ms")
+            Assert.Equal(SOIS, b.Texto("Label1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Fechar_a_janela_fecha_os_quatro_canais()
+        Dim rov1 = Feeds(GPS, GYRO, ROV, INERCIAL)
+        Using b As New Bancada(rov1)
+            b.Conecta(True)
+            Assert.True(Bancada.Espera(Function() b.Texto("Label1") = SOIS), b.Texto("Label1"))
+            For Each f In rov1
+                f.Texto = ""
+            Next
+            Bancada.Espera(Function() False, 500)
+            b.Form.Close()
+            Assert.True(Bancada.Espera(Function() rov1.All(Function(f) f.Fechado())))
         End Using
     End Sub
 End Class
