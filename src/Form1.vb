@@ -258,7 +258,7 @@ Public Class Form1
 
                     ' Controls belong to the UI thread, so this reader updates them through
                     ' Invoke.
-                    TextBox1.Invoke(Sub() TextBox1.Text = Mid(Dados_1, pos_NMEA, pos_fim - pos_NMEA))
+                    TextBox1.Invoke(Sub() TextBox1.Text = data)
                     If lines.Length > 5 Then
                         ' Field 2 is latitude and field 3 its hemisphere. "S" makes the value
                         ' negative, and field 5 "W" does the same for longitude in field 4.

@@ -86,9 +86,14 @@ Public Class Bancada
         Return condicao()
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    ''' <summary>Stops the feeds sending and lets the readers take in what was sent.</summary>
+    Public Sub Silencia()
         feeds.ForEach(Sub(f) f.Texto = "")
         Espera(Function() False, 500)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Silencia()
         Form.Dispose()
         seriais.ForEach(Sub(s) s.Kill())
     End Sub

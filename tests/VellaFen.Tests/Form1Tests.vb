@@ -138,10 +138,7 @@ Public Class Form1Tests
         Using b As New Bancada(rov1)
             b.Conecta(True)
             Assert.True(Bancada.Espera(Function() b.Texto("Label1") = SOIS), b.Texto("Label1"))
-            For Each f In rov1
-                f.Texto = ""
-            Next
-            Bancada.Espera(Function() False, 500)
+            b.Silencia()
             b.Form.Close()
             Assert.True(Bancada.Espera(Function() rov1.All(Function(f) f.Fechado())))
         End Using
