@@ -238,7 +238,7 @@ Public Class Form1
             ' read size. Unread bytes stay zero and are decoded too.
             buffer = New Byte(clientSocket1.ReceiveBufferSize) {}
             Try
-                If serverStream1.Read(buffer, 0, CInt(clientSocket1.ReceiveBufferSize)) = 0 Then Exit While
+                If serverStream1.Read(buffer, 0, clientSocket1.ReceiveBufferSize) = 0 Then Exit While
             Catch
                 Exit While
             End Try
@@ -290,7 +290,7 @@ Public Class Form1
         While clientSocket2.Connected
             buffer = New Byte(clientSocket2.ReceiveBufferSize) {}
             Try
-                If serverStream2.Read(buffer, 0, CInt(clientSocket2.ReceiveBufferSize)) = 0 Then Exit While
+                If serverStream2.Read(buffer, 0, clientSocket2.ReceiveBufferSize) = 0 Then Exit While
             Catch
                 Exit While
             End Try
@@ -332,7 +332,7 @@ Public Class Form1
         While clientSocket3.Connected
             buffer = New Byte(clientSocket3.ReceiveBufferSize) {}
             Try
-                If serverStream3.Read(buffer, 0, CInt(clientSocket3.ReceiveBufferSize)) = 0 Then Exit While
+                If serverStream3.Read(buffer, 0, clientSocket3.ReceiveBufferSize) = 0 Then Exit While
             Catch
                 Exit While
             End Try
@@ -372,7 +372,7 @@ Public Class Form1
         While clientSocket4.Connected
             buffer = New Byte(clientSocket4.ReceiveBufferSize) {}
             Try
-                lidos = serverStream4.Read(buffer, 0, CInt(clientSocket4.ReceiveBufferSize))
+                lidos = serverStream4.Read(buffer, 0, clientSocket4.ReceiveBufferSize)
             Catch
                 Exit While
             End Try
