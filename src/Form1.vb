@@ -357,7 +357,6 @@ Public Class Form1
                         Q_Pitch_ROV = Trim(lines(5))
                         Q_Roll_ROV = Trim(lines(4))
                     End If
-                    TextBox3.Invoke(Sub() TextBox3.Text = data)
 
 
                 End If
