@@ -254,24 +254,24 @@ Public Class Form1
                 If pos_fim > pos_NMEA Then
                     ' Mid takes a length: the sentence runs from the key up to its line end.
                     Dim data As String = Mid(Dados_1, pos_NMEA, pos_fim - pos_NMEA)
-                    Dim lines As String() = data.Split(New Char() {","c})
+                    Dim campos As String() = data.Split(New Char() {","c})
 
                     ' Controls belong to the UI thread, so this reader updates them through
                     ' Invoke.
                     TextBox1.Invoke(Sub() TextBox1.Text = data)
-                    If lines.Length > 5 Then
+                    If campos.Length > 5 Then
                         ' Field 2 is latitude and field 3 its hemisphere. "S" makes the value
                         ' negative, and field 5 "W" does the same for longitude in field 4.
-                        If lines(3) = "S" Then
-                            Q_Lat_Ship = "-" & Trim(lines(2))
+                        If campos(3) = "S" Then
+                            Q_Lat_Ship = "-" & Trim(campos(2))
                         Else
-                            Q_Lat_Ship = lines(2)
+                            Q_Lat_Ship = campos(2)
                         End If
 
-                        If lines(5) = "W" Then
-                            Q_Long_Ship = "-" & Trim(lines(4))
+                        If campos(5) = "W" Then
+                            Q_Long_Ship = "-" & Trim(campos(4))
                         Else
-                            Q_Long_Ship = lines(4)
+                            Q_Long_Ship = campos(4)
 
                         End If
                     End If
@@ -311,9 +311,9 @@ Public Class Form1
 
 
                     Dim mensagem As String = Mid(Dados_2, pos_NMEA, pos_fim - pos_NMEA)
-                    Dim lines As String() = mensagem.Split(New Char() {","c})
-                    If lines.Length > 1 Then
-                        Q_Head_Ship = lines(1)
+                    Dim campos As String() = mensagem.Split(New Char() {","c})
+                    If campos.Length > 1 Then
+                        Q_Head_Ship = campos(1)
                     End If
 
                     TextBox2.Invoke(Sub() TextBox2.Text = mensagem)
@@ -346,16 +346,16 @@ Public Class Form1
             If pos_NMEA <> 0 Then
                 If pos_fim > pos_NMEA Then
                     Dim data As String = Mid(Dados_3, pos_NMEA, pos_fim - pos_NMEA)
-                    Dim lines As String() = data.Split(New Char() {","c})
+                    Dim campos As String() = data.Split(New Char() {","c})
                     TextBox3.Invoke(Sub() TextBox3.Text = data)
-                    If lines.Length > 5 Then
+                    If campos.Length > 5 Then
                         ' Field order is heading, depth, altitude, roll, then pitch. Fields 4 and
                         ' 5 map to roll and pitch in that order.
-                        Q_Head_ROV = Trim(lines(1))
-                        Q_Depth_ROV = Trim(lines(2))
-                        Q_Alt_ROV = Trim(lines(3))
-                        Q_Pitch_ROV = Trim(lines(5))
-                        Q_Roll_ROV = Trim(lines(4))
+                        Q_Head_ROV = Trim(campos(1))
+                        Q_Depth_ROV = Trim(campos(2))
+                        Q_Alt_ROV = Trim(campos(3))
+                        Q_Pitch_ROV = Trim(campos(5))
+                        Q_Roll_ROV = Trim(campos(4))
                     End If
 
 
@@ -394,17 +394,17 @@ Public Class Form1
 
                         Dim data4 As String = Mid(Acumulado_4, pos_inicio, pos_fim - pos_inicio)
                         TextBox4.Invoke(Sub() TextBox4.Text = data4)
-                        Dim lines4 As String() = data4.Split(New Char() {","c})
-                        If lines4.Length > 5 Then
-                            If lines4(3) = "S" Then
-                                Q_Lat_ROV = "-" & Trim(lines4(2))
+                        Dim campos4 As String() = data4.Split(New Char() {","c})
+                        If campos4.Length > 5 Then
+                            If campos4(3) = "S" Then
+                                Q_Lat_ROV = "-" & Trim(campos4(2))
                             Else
-                                Q_Lat_ROV = lines4(2)
+                                Q_Lat_ROV = campos4(2)
                             End If
-                            If lines4(5) = "W" Then
-                                Q_Long_ROV = "-" & Trim(lines4(4))
+                            If campos4(5) = "W" Then
+                                Q_Long_ROV = "-" & Trim(campos4(4))
                             Else
-                                Q_Long_ROV = lines4(4)
+                                Q_Long_ROV = campos4(4)
 
                             End If
                         End If
